@@ -360,7 +360,7 @@ Public Class Form1
         randValue = iprd.Next.ToString
 
         '先检测注册表中是否有该项
-        If My.Computer.Registry.GetValue("HKEY_Current_User\software\Hdr", "reg", Nothing) Is Nothing Then
+        If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\software\Hdr", "reg", Nothing) Is Nothing Then
             Dim regkey1 As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser
             Dim newkey1 As Microsoft.Win32.RegistryKey = regkey1.CreateSubKey("software\Hdr")
             newkey1.SetValue("reg", "", Microsoft.Win32.RegistryValueKind.String)
@@ -370,10 +370,11 @@ Public Class Form1
         Varand = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(reg, True).GetValue("rand")
         '再检测注册表中是否有该项
 
-        If My.Computer.Registry.GetValue("HKEY_Current_User\software\Hdr", "rand", Nothing) Is Nothing Then
+        If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\software\Hdr", "rand", Nothing) Is Nothing Then
             Dim regkey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser
             Dim newkey As Microsoft.Win32.RegistryKey = regkey.CreateSubKey("software\Hdr")
             newkey.SetValue("rand", randValue, Microsoft.Win32.RegistryValueKind.String)
+            Varand = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(reg, True).GetValue("rand")
         Else
             If Varand = "" Then
                 Dim regkey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser
