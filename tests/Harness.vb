@@ -1,0 +1,132 @@
+' Starts Form1 as the program does, on a fresh copy of data.mdb and an empty registry key, and plays
+' the user and the client: clicks, dialogs and one line over TCP. Form1 keeps its files beside the
+' program that runs, here the test host.
+Public NotInheritable Class Server
+    Implements IDisposable
+
+    Public Shared ReadOnly DataFile As String = Path.Combine(Application.StartupPath, "data.mdb")
+    Public Form As 电脑资产管理_服务器端.Form1
+    Public Port As Integer
+
+    ' Rows given as (使用人, MAC地址) are in data.mdb before the program starts.
+    Public Sub New(ParamArray rows As String()())
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data.mdb"), DataFile, True)
+        For Each row In rows
+            Sql(DataFile, "insert into Hardware ([使用人], [MAC地址]) values (?, ?)", row)
+        Next
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("software\Hdr", False)
+        Dim shown As New ManualResetEventSlim
+        Dim ui As New Thread(Sub()
+                                 Form = New 电脑资产管理_服务器端.Form1
+                                 AddHandler Form.Shown, Sub() shown.Set()
+                                 Application.Run(Form)
+                             End Sub)
+        ui.SetApartmentState(ApartmentState.STA)
+        ui.Start()
+        Assert.True(shown.Wait(60000), "Form1 did not open")
+    End Sub
+
+    Public Function Find(Of T As Control)(ByVal name As String) As T
+        Return CType(Form.Controls.Find(name, True)(0), T)
+    End Function
+
+    Public Function Ui(Of T)(ByVal work As Func(Of T)) As T
+        Return CType(Form.Invoke(work), T)
+    End Function
+
+    Public Sub Ui(ByVal work As Action)
+        Form.Invoke(work)
+    End Sub
+
+    ' A click whose handler waits on a dialog: the test answers the dialog meanwhile.
+    Public Sub ClickLater(ByVal button As String)
+        Form.BeginInvoke(New Action(Sub() Find(Of Button)(button).PerformClick()))
+    End Sub
+
+    Public Shared Function Sql(ByVal file As String, ByVal text As String, ParamArray values As Object()) As DataTable
+        Using cn As New SqliteConnection("Data Source=" & file)
+            cn.Open()
+            Using cmd As New SqliteCommand(text, cn)
+                For Each value In values
+                    cmd.Parameters.Add(New SqliteParameter With {.Value = value})
+                Next
+                Dim table As New DataTable
+                table.Load(cmd.ExecuteReader())
+                Return table
+            End Using
+        End Using
+    End Function
+
+    Public Shared Function WaitForm(ByVal typeName As String) As Form
+        For i = 1 To 300
+            For Each open As Form In Application.OpenForms
+                If open.GetType().Name = typeName Then Return open
+            Next
+            Thread.Sleep(100)
+        Next
+        Throw New TimeoutException(typeName & " did not open")
+    End Function
+
+    ' Closes the next MessageBox and returns its text.
+    Public Shared Function AnswerMessage() As String
+        Dim box As Form = WaitForm("MessageBoxForm")
+        Dim text As String = box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box)
+        box.Invoke(New Action(AddressOf box.Close))
+        Return text
+    End Function
+
+    ' Types the file name into the next open or save dialog and confirms it.
+    Public Shared Sub AnswerFileDialog(ByVal fileName As String)
+        Dim dialog As Form = WaitForm("FileDialogForm")
+        dialog.Invoke(New Action(Sub()
+                                     Dim controls = dialog.Controls.Cast(Of Control)()
+                                     controls.OfType(Of ComboBox)().First(Function(c) c.Name = "" AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = fileName
+                                     controls.OfType(Of Button)().First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
+                                 End Sub))
+    End Sub
+
+    ' Clicks 启动服务 on a free port.
+    Public Sub StartService()
+        Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        probe.Start()
+        Port = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
+        probe.Stop()
+        Ui(Sub()
+               Find(Of TextBox)("TextBox5").Text = Port
+               Find(Of Button)("Button1").PerformClick()
+           End Sub)
+    End Sub
+
+    ' Sends one client line; the task ends when the server has closed the connection.
+    Public Function Submit(ByVal line As String) As Tasks.Task
+        Return Tasks.Task.Run(Sub()
+                                  Dim client As New Net.Sockets.TcpClient
+                                  For i = 1 To 50
+                                      Try
+                                          client.Connect(Net.IPAddress.Loopback, Port)
+                                          Exit For
+                                      Catch ex As Net.Sockets.SocketException
+                                          Thread.Sleep(100)
+                                      End Try
+                                  Next
+                                  Using stream = client.GetStream()
+                                      Dim bytes = Text.Encoding.UTF8.GetBytes(line & vbLf)
+                                      stream.Write(bytes, 0, bytes.Length)
+                                      stream.ReadTimeout = 30000
+                                      stream.Read(New Byte(0) {}, 0, 1)
+                                  End Using
+                              End Sub)
+    End Function
+
+    Public Shared Function ClientLine(ByVal user As String, ByVal mac As String) As String
+        Return "使用人:" & user & "|部门:财务部|CPU:i5-8400|主板:B360M|内存:8G|硬盘:500G|显卡:UHD630|显示器:P2419H|操作系统:Windows 10|MAC地址:" & mac & "|IP:127.0.0.1|计算机名:PC-01|软件列表:WPS;QQ;微信|备注:新机"
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each open In Application.OpenForms.Cast(Of Form)().ToArray()
+            open.Invoke(New Action(AddressOf open.Close))
+        Next
+        File.Delete(DataFile)
+        File.Delete(Path.Combine(Application.StartupPath, "IP.TXT"))
+    End Sub
+End Class
