@@ -65,7 +65,7 @@ Public Class Form1
         '-----------读完成 建立发送通道
         Dim nsStream As NetworkStream = tcClient.GetStream()                                     '当所有申请的端口都侦听到了，此时本端与所有申请的端口建立了会话chanel
 
-        srRead = New StreamReader(nsStream)
+        Dim srRead As StreamReader = New StreamReader(nsStream)
         '-------------------持续读-----------------------------------
         Dim sRead As String
         Do While (blistener)
@@ -75,7 +75,7 @@ Public Class Form1
                 nsStream.Close()
                 srRead.Close()
                 tcClient.Close()
-                thd.Abort()
+                Thread.CurrentThread.Abort()
                 Exit Sub
             End If
             Dim sysm As String = DateTime.Now.ToShortTimeString()
@@ -141,7 +141,7 @@ Public Class Form1
                         nsStream.Close()
                         srRead.Close()
                         tcClient.Close()
-                        thd.Abort()
+                        Thread.CurrentThread.Abort()
                         Exit Sub
                     End If
                     If MAC.Length >= 244 Then
@@ -239,7 +239,7 @@ Public Class Form1
                     nsStream.Close()
                     srRead.Close()
                     tcClient.Close()
-                    thd.Abort()
+                    Thread.CurrentThread.Abort()
                     Exit Sub
                 End If
 
@@ -247,7 +247,7 @@ Public Class Form1
                 nsStream.Close()
                 srRead.Close()
                 tcClient.Close()
-                thd.Abort()
+                Thread.CurrentThread.Abort()
                 Exit Sub
             End If
 
