@@ -6,14 +6,12 @@ Public NotInheritable Class Server
 
     Public Shared ReadOnly DataFile As String = Path.Combine(Application.StartupPath, "data.mdb")
     Public Form As 电脑资产管理_服务器端.Form1
+    Private Shared thisMachine As String
     Public Port As Integer
 
-    ' Rows given as (使用人, MAC地址) are in data.mdb before the program starts.
+    ' Rows given as (使用人, MAC地址) are in data.mdb, with a software list, before the program starts.
     Public Sub New(ParamArray rows As String()())
-        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data.mdb"), DataFile, True)
-        For Each row In rows
-            Sql(DataFile, "insert into Hardware ([使用人], [MAC地址]) values (?, ?)", row)
-        Next
+        AddRows(DataFile, rows)
         Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("software\Hdr", False)
         Dim shown As New ManualResetEventSlim
         Dim ui As New Thread(Sub()
@@ -24,6 +22,24 @@ Public NotInheritable Class Server
         ui.SetApartmentState(ApartmentState.STA)
         ui.Start()
         Assert.True(shown.Wait(60000), "Form1 did not open")
+    End Sub
+
+    ' This machine's MAC address, as Form1 finds it.
+    Public Shared Function ThisMac() As String
+        If thisMachine Is Nothing Then
+            Using probe As New Server()
+                thisMachine = probe.Form.netid
+            End Using
+        End If
+        Return thisMachine
+    End Function
+
+    ' A new database file from the shipped data.mdb, holding the given rows.
+    Public Shared Sub AddRows(ByVal file As String, ParamArray rows As String()())
+        IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data.mdb"), file, True)
+        For Each row In rows
+            Sql(file, "insert into Hardware ([使用人], [MAC地址], [软件列表]) values (?, ?, 'WPS;QQ;微信')", row)
+        Next
     End Sub
 
     Public Function Find(Of T As Control)(ByVal name As String) As T
@@ -77,7 +93,7 @@ Public NotInheritable Class Server
 
     ' Types the file name into the next open or save dialog and confirms it.
     Public Shared Sub AnswerFileDialog(ByVal fileName As String)
-        Dim dialog As Form = WaitForm("FileDialogForm")
+        Dim dialog As Form = WaitForm("DialogForm")
         dialog.Invoke(New Action(Sub()
                                      Dim controls = dialog.Controls.Cast(Of Control)()
                                      controls.OfType(Of ComboBox)().First(Function(c) c.Name = "" AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = fileName
@@ -97,24 +113,30 @@ Public NotInheritable Class Server
            End Sub)
     End Sub
 
-    ' Sends one client line; the task ends when the server has closed the connection.
-    Public Function Submit(ByVal line As String) As Tasks.Task
+    ' Connects a client for each line, all at once, then sends the lines one after another, each
+    ' when the server has closed the connection before it; the task ends when the last one is closed.
+    Public Function Submit(ParamArray lines As String()) As Tasks.Task
         Return Tasks.Task.Run(Sub()
-                                  Dim client As New Net.Sockets.TcpClient
-                                  For i = 1 To 50
-                                      Try
-                                          client.Connect(Net.IPAddress.Loopback, Port)
-                                          Exit For
-                                      Catch ex As Net.Sockets.SocketException
-                                          Thread.Sleep(100)
-                                      End Try
+                                  Dim clients = lines.Select(Function(line) New Net.Sockets.TcpClient).ToArray()
+                                  For Each client In clients
+                                      For i = 1 To 50
+                                          Try
+                                              client.Connect(Net.IPAddress.Loopback, Port)
+                                              Exit For
+                                          Catch ex As Net.Sockets.SocketException
+                                              Thread.Sleep(100)
+                                          End Try
+                                      Next
                                   Next
-                                  Using stream = client.GetStream()
-                                      Dim bytes = Text.Encoding.UTF8.GetBytes(line & vbLf)
-                                      stream.Write(bytes, 0, bytes.Length)
-                                      stream.ReadTimeout = 30000
-                                      stream.Read(New Byte(0) {}, 0, 1)
-                                  End Using
+                                  If clients.Length > 1 Then Thread.Sleep(500)
+                                  For i = 0 To lines.Length - 1
+                                      Using stream = clients(i).GetStream()
+                                          Dim bytes = Text.Encoding.UTF8.GetBytes(lines(i) & vbLf)
+                                          stream.Write(bytes, 0, bytes.Length)
+                                          stream.ReadTimeout = 30000
+                                          stream.Read(New Byte(0) {}, 0, 1)
+                                      End Using
+                                  Next
                               End Sub)
     End Function
 
@@ -123,7 +145,7 @@ Public NotInheritable Class Server
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each open In Application.OpenForms.Cast(Of Form)().ToArray()
+        For Each open In Application.OpenForms.Cast(Of Form)().Reverse().ToArray()
             open.Invoke(New Action(AddressOf open.Close))
         Next
         File.Delete(DataFile)

@@ -4,16 +4,170 @@ Public Class ServerTests
 
     <Fact>
     Public Sub StartShowsMachineCodeAndLatestRecordOfThisMachine()
-        Dim mac As String
-        Using probe As New Server()
-            mac = probe.Form.netid
-        End Using
-        Using server As New Server({"张三", mac}, {"李四", "00:11:22:33:44:55"}, {"王五", mac})
+        Using server As New Server({"张三", Server.ThisMac}, {"李四", "00:11:22:33:44:55"}, {"王五", Server.ThisMac})
             Assert.Equal("电脑资产管理_服务端(试用版) V2.5", server.Ui(Function() server.Form.Text))
             Assert.NotEqual("", server.Ui(Function() server.Find(Of TextBox)("TextBox2").Text))
             Dim grid = server.Find(Of DataGridView)("DataGridView1")
             Assert.Equal("王五", server.Ui(Function() grid.Rows(0).Cells("使用人").Value))
             Assert.Equal("资产总数:1", server.Ui(Function() server.Find(Of Label)("Label8").Text))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub StartServiceListensOnThePortAndWritesIpFile()
+        Using server As New Server()
+            server.StartService()
+            Assert.Equal("服务已经启动！", server.Ui(Function() server.Find(Of Label)("Label1").Text))
+            Assert.StartsWith("服务器IP:", server.Ui(Function() server.Find(Of Label)("Label2").Text))
+            Assert.False(server.Ui(Function() server.Find(Of TextBox)("TextBox5").Enabled))
+            Assert.Contains("Port:" & server.Port, File.ReadAllText(Path.Combine(Application.StartupPath, "IP.TXT")))
+            Using client As New Net.Sockets.TcpClient
+                client.Connect(Net.IPAddress.Loopback, server.Port)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SubmissionOfThisMachineIsLoggedAndStored()
+        Using server As New Server()
+            server.StartService()
+            server.Submit(Server.ClientLine("张三", server.Form.netid)).Wait()
+            Assert.Contains("张三的信息提交", server.Ui(Function() server.Find(Of TextBox)("TextBox1").Text))
+            Dim row = Server.Sql(Server.DataFile, "select * from Hardware").Rows.Cast(Of DataRow).Single()
+            Assert.Equal({"张三", "财务部", "i5-8400", server.Form.netid, "127.0.0.1", "PC-01", "WPS;QQ;微信", "新机"},
+                         {row("使用人"), row("部门"), row("CPU"), row("MAC地址"), row("IP"), row("计算机名"), row("软件列表"), row("备注")})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LineWithoutUserOrMacStoresNothing()
+        Using server As New Server()
+            server.StartService()
+            server.Submit(Server.ClientLine("张三", server.Form.netid).Replace("使用人:张三|", "")).Wait()
+            server.Submit(Server.ClientLine("张三", "")).Wait()
+            Assert.Equal(0, Server.Sql(Server.DataFile, "select * from Hardware").Rows.Count)
+            Assert.Equal("", server.Ui(Function() server.Find(Of TextBox)("TextBox1").Text))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TrialRefusesAnotherMachineAndTakesThisOne()
+        Using server As New Server()
+            server.StartService()
+            Dim other = server.Submit(Server.ClientLine("李四", "00:11:22:33:44:55"))
+            Assert.Equal("收到新信息，注册后可添加非本机信息！", Server.AnswerMessage())
+            other.Wait()
+            server.Submit(Server.ClientLine("张三", server.Form.netid)).Wait()
+            Assert.Equal({"张三"}, Server.Sql(Server.DataFile, "select [使用人] from Hardware").Rows.Cast(Of DataRow).Select(Function(r) r(0)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SameMacSentTwiceUpdatesItsRow()
+        Using server As New Server()
+            server.StartService()
+            server.Submit(Server.ClientLine("张三", server.Form.netid)).Wait()
+            server.Submit(Server.ClientLine("王五", server.Form.netid)).Wait()
+            Assert.Equal({"王五"}, Server.Sql(Server.DataFile, "select [使用人] from Hardware").Rows.Cast(Of DataRow).Select(Function(r) r(0)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RefreshReloadsTheTable()
+        Using server As New Server()
+            server.StartService()
+            server.Submit(Server.ClientLine("张三", server.Form.netid)).Wait()
+            server.Ui(Sub() server.Find(Of Button)("Button3").PerformClick())
+            Assert.Equal("张三", server.Ui(Function() server.Find(Of DataGridView)("DataGridView1").Rows(0).Cells("使用人").Value))
+            Assert.Equal("资产总数:1", server.Ui(Function() server.Find(Of Label)("Label8").Text))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SaveStoresChangedAddedAndDeletedRows()
+        Using server As New Server({"张三", Server.ThisMac})
+            Dim table As DataTable = server.Ui(Function() server.Find(Of DataGridView)("DataGridView1").DataSource)
+            server.Ui(Sub()
+                          table.Rows(0)("备注") = "已检修"
+                          table.Rows.Add()("使用人") = "赵六"
+                      End Sub)
+            server.ClickLater("Button2")
+            Assert.Equal("保存成功", Server.AnswerMessage())
+            Assert.Equal({"张三 已检修", "赵六 "}, Server.Sql(Server.DataFile, "select [使用人] || ' ' || ifnull([备注], '') from Hardware order by Id").Rows.Cast(Of DataRow).Select(Function(r) r(0)))
+            server.Ui(Sub() server.Find(Of Button)("Button3").PerformClick())
+            table = server.Ui(Function() server.Find(Of DataGridView)("DataGridView1").DataSource)
+            server.Ui(Sub() table.Rows(0).Delete())
+            server.ClickLater("Button2")
+            Assert.Equal("保存成功", Server.AnswerMessage())
+            Assert.Equal({"赵六"}, Server.Sql(Server.DataFile, "select [使用人] from Hardware").Rows.Cast(Of DataRow).Select(Function(r) r(0)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExportWritesHeadersThenRowsTabSeparated()
+        Dim target = Path.Combine(Path.GetTempPath(), "资产.xls")
+        File.Delete(target)
+        Using server As New Server({"张三", Server.ThisMac})
+            server.ClickLater("Button6")
+            Server.AnswerFileDialog(target)
+            Assert.Equal("导出成功!", Server.AnswerMessage())
+        End Using
+        Dim lines = File.ReadAllLines(target, Text.Encoding.Default)
+        Assert.StartsWith("Id" & vbTab & "使用人" & vbTab & "部门" & vbTab, lines(0))
+        Assert.StartsWith("1" & vbTab & "张三" & vbTab, lines(1))
+    End Sub
+
+    <Fact>
+    Public Sub FilterKeepsMatchingRowsAndCounts()
+        Using server As New Server({"张三", Server.ThisMac})
+            server.Ui(Sub() server.Find(Of ComboBox)("ComboBox1").Text = "软件列表")
+            For Each word In {"QQ", "Office"}
+                server.Ui(Sub()
+                              server.Find(Of TextBox)("TextBox4").Text = word
+                              server.Find(Of Button)("Button7").PerformClick()
+                          End Sub)
+                Assert.Equal(If(word = "QQ", "资产总数:1", "资产总数:0"), server.Ui(Function() server.Find(Of Label)("Label8").Text))
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DoubleClickOnSoftwareListShowsOneProgramALine()
+        Using server As New Server({"张三", Server.ThisMac})
+            server.Ui(Sub()
+                          Dim grid = server.Find(Of DataGridView)("DataGridView1")
+                          grid.CurrentCell = grid.Rows(0).Cells("软件列表")
+                          GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {EventArgs.Empty})
+                      End Sub)
+            Dim list = Server.WaitForm("Form2")
+            Assert.Equal({"WPS", "QQ", "微信"}, server.Ui(Function() list.Controls("TextBox1").Text.Split({vbCrLf}, StringSplitOptions.None)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MergeAddsTheRowsOfAnotherDatabase()
+        Dim other = Path.Combine(Path.GetTempPath(), "other.mdb")
+        Server.AddRows(other, {"李四", "00:11:22:33:44:55"}, {"王五", "00:11:22:33:44:66"})
+        Using server As New Server({"张三", Server.ThisMac})
+            server.ClickLater("Button8")
+            Server.AnswerFileDialog(other)
+            Dim stored = Function() Server.Sql(Server.DataFile, "select [使用人] from Hardware order by Id").Rows.Cast(Of DataRow).Select(Function(r) r(0)).ToArray()
+            For i = 1 To 100
+                If stored().Length = 3 Then Exit For
+                Thread.Sleep(100)
+            Next
+            Assert.Equal({"张三", "李四", "王五"}, stored())
+            Assert.Equal(3, server.Ui(Function() server.Find(Of DataGridView)("DataGridView1").Rows.Count - 1))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ClientsConnectedAtOnceAreAllTaken()
+        Using server As New Server()
+            server.StartService()
+            server.Submit(Server.ClientLine("张三", server.Form.netid), Server.ClientLine("王五", server.Form.netid)).Wait()
+            Assert.Contains("王五的信息提交", server.Ui(Function() server.Find(Of TextBox)("TextBox1").Text))
+            Assert.Equal({"王五"}, Server.Sql(Server.DataFile, "select [使用人] from Hardware").Rows.Cast(Of DataRow).Select(Function(r) r(0)))
         End Using
     End Sub
 
