@@ -366,7 +366,7 @@ Public Class Form1
             newkey1.SetValue("reg", "", Microsoft.Win32.RegistryValueKind.String)
         End If
         Dim reg As String = "Software\Hdr" '软件的基本注册表项，自己定
-        Va = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(reg, True).GetValue("REG")
+        Va = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(reg, True).GetValue("reg")
         Varand = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(reg, True).GetValue("rand")
         '再检测注册表中是否有该项
 
