@@ -171,4 +171,29 @@ Public Class ServerTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub CopyPutsTheMachineCodeOnTheClipboard()
+        Using server As New Server()
+            server.Ui(Sub()
+                          server.Find(Of TabControl)("TabControl1").SelectedIndex = 1
+                          server.Find(Of Button)("Button4").PerformClick()
+                      End Sub)
+            Assert.Equal(server.Ui(Function() server.Find(Of TextBox)("TextBox2").Text), server.Ui(Function() Clipboard.GetText()))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WrongRegistrationCodeIsRefusedAndNotStored()
+        Using server As New Server()
+            server.Ui(Sub()
+                          server.Find(Of TabControl)("TabControl1").SelectedIndex = 1
+                          server.Find(Of TextBox)("TextBox3").Text = "1234567"
+                      End Sub)
+            server.ClickLater("Button5")
+            Assert.Equal("请输入正确的注册码!", Server.AnswerMessage())
+            Assert.Equal("", Microsoft.Win32.Registry.CurrentUser.OpenSubKey("software\Hdr").GetValue("reg"))
+            Assert.Equal("电脑资产管理_服务端(试用版) V2.5", server.Ui(Function() server.Form.Text))
+        End Using
+    End Sub
+
 End Class
