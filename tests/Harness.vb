@@ -73,6 +73,11 @@ Public NotInheritable Class Server
         End Using
     End Function
 
+    ' One column of the rows stored in data.mdb, in the order they were added.
+    Public Shared Function Stored(Optional ByVal column As String = "[使用人]") As Object()
+        Return Sql(DataFile, "select " & column & " from Hardware order by Id").Rows.Cast(Of DataRow).Select(Function(r) r(0)).ToArray()
+    End Function
+
     Public Shared Function WaitForm(ByVal typeName As String) As Form
         For i = 1 To 300
             For Each open As Form In Application.OpenForms

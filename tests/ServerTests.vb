@@ -45,7 +45,7 @@ Public Class ServerTests
             server.StartService()
             server.Submit(Server.ClientLine("张三", server.Form.netid).Replace("使用人:张三|", "")).Wait()
             server.Submit(Server.ClientLine("张三", "")).Wait()
-            Assert.Equal(0, Server.Sql(Server.DataFile, "select * from Hardware").Rows.Count)
+            Assert.Empty(Server.Stored())
             Assert.Equal("", server.Ui(Function() server.Find(Of TextBox)("TextBox1").Text))
         End Using
     End Sub
@@ -58,17 +58,7 @@ Public Class ServerTests
             Assert.Equal("收到新信息，注册后可添加非本机信息！", Server.AnswerMessage())
             other.Wait()
             server.Submit(Server.ClientLine("张三", server.Form.netid)).Wait()
-            Assert.Equal({"张三"}, Server.Sql(Server.DataFile, "select [使用人] from Hardware").Rows.Cast(Of DataRow).Select(Function(r) r(0)))
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub SameMacSentTwiceUpdatesItsRow()
-        Using server As New Server()
-            server.StartService()
-            server.Submit(Server.ClientLine("张三", server.Form.netid)).Wait()
-            server.Submit(Server.ClientLine("王五", server.Form.netid)).Wait()
-            Assert.Equal({"王五"}, Server.Sql(Server.DataFile, "select [使用人] from Hardware").Rows.Cast(Of DataRow).Select(Function(r) r(0)))
+            Assert.Equal({"张三"}, Server.Stored())
         End Using
     End Sub
 
@@ -93,13 +83,13 @@ Public Class ServerTests
                       End Sub)
             server.ClickLater("Button2")
             Assert.Equal("保存成功", Server.AnswerMessage())
-            Assert.Equal({"张三 已检修", "赵六 "}, Server.Sql(Server.DataFile, "select [使用人] || ' ' || ifnull([备注], '') from Hardware order by Id").Rows.Cast(Of DataRow).Select(Function(r) r(0)))
+            Assert.Equal({"张三 已检修", "赵六 "}, Server.Stored("[使用人] || ' ' || ifnull([备注], '')"))
             server.Ui(Sub() server.Find(Of Button)("Button3").PerformClick())
             table = server.Ui(Function() server.Find(Of DataGridView)("DataGridView1").DataSource)
             server.Ui(Sub() table.Rows(0).Delete())
             server.ClickLater("Button2")
             Assert.Equal("保存成功", Server.AnswerMessage())
-            Assert.Equal({"赵六"}, Server.Sql(Server.DataFile, "select [使用人] from Hardware").Rows.Cast(Of DataRow).Select(Function(r) r(0)))
+            Assert.Equal({"赵六"}, Server.Stored())
         End Using
     End Sub
 
@@ -151,23 +141,22 @@ Public Class ServerTests
         Using server As New Server({"张三", Server.ThisMac})
             server.ClickLater("Button8")
             Server.AnswerFileDialog(other)
-            Dim stored = Function() Server.Sql(Server.DataFile, "select [使用人] from Hardware order by Id").Rows.Cast(Of DataRow).Select(Function(r) r(0)).ToArray()
             For i = 1 To 100
-                If stored().Length = 3 Then Exit For
+                If Server.Stored().Length = 3 Then Exit For
                 Thread.Sleep(100)
             Next
-            Assert.Equal({"张三", "李四", "王五"}, stored())
+            Assert.Equal({"张三", "李四", "王五"}, Server.Stored())
             Assert.Equal(3, server.Ui(Function() server.Find(Of DataGridView)("DataGridView1").Rows.Count - 1))
         End Using
     End Sub
 
     <Fact>
-    Public Sub ClientsConnectedAtOnceAreAllTaken()
+    Public Sub ClientsConnectedAtOnceAreAllTakenAndTheSameMacUpdatesItsRow()
         Using server As New Server()
             server.StartService()
             server.Submit(Server.ClientLine("张三", server.Form.netid), Server.ClientLine("王五", server.Form.netid)).Wait()
             Assert.Contains("王五的信息提交", server.Ui(Function() server.Find(Of TextBox)("TextBox1").Text))
-            Assert.Equal({"王五"}, Server.Sql(Server.DataFile, "select [使用人] from Hardware").Rows.Cast(Of DataRow).Select(Function(r) r(0)))
+            Assert.Equal({"王五"}, Server.Stored())
         End Using
     End Sub
 
