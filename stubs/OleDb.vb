@@ -88,7 +88,6 @@ Namespace Global.System.Data.OleDb
 
     Public Class OleDbDataAdapter
         Friend ReadOnly Adapter As SqliteDataAdapter
-        Private insert As OleDbCommand
 
         Public Sub New(ByVal selectCommandText As String, ByVal selectConnection As OleDbConnection)
             SelectCommand = New OleDbCommand(selectCommandText, selectConnection)
@@ -101,12 +100,8 @@ Namespace Global.System.Data.OleDb
 
         Public ReadOnly Property SelectCommand As OleDbCommand
 
-        Public Property InsertCommand As OleDbCommand
-            Get
-                Return insert
-            End Get
+        Public WriteOnly Property InsertCommand As OleDbCommand
             Set(ByVal value As OleDbCommand)
-                insert = value
                 Adapter.InsertCommand = value.Command
             End Set
         End Property
