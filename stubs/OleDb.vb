@@ -5,12 +5,21 @@ Namespace Global.System.Data.OleDb
 
     Public Class OleDbConnection
         Friend ReadOnly Connection As SqliteConnection
+        ' The commands made on it. SQLite keeps the file open past Close while their statements are
+        ' prepared, Jet does not: they are finalized whenever the connection closes.
+        Friend ReadOnly Commands As New HashSet(Of SqliteCommand)
 
         ' Takes the Data Source of a Jet connection string; a missing file fails, as with Jet.
         Public Sub New(ByVal connectionString As String)
             Dim jet As New Common.DbConnectionStringBuilder With {.ConnectionString = connectionString}
             Dim sqlite As New SqliteConnectionStringBuilder With {.DataSource = CStr(jet("Data Source")).Replace("\", "/"), .FailIfMissing = True}
             Connection = New SqliteConnection(sqlite.ConnectionString)
+            AddHandler Connection.StateChange, Sub(sender, e)
+                                                   If e.CurrentState <> ConnectionState.Closed Then Return
+                                                   For Each command As SqliteCommand In Commands
+                                                       command.Connection = Connection
+                                                   Next
+                                               End Sub
         End Sub
 
         Public Sub Open()
@@ -29,6 +38,7 @@ Namespace Global.System.Data.OleDb
             ' Jet's "select top N ..." is SQLite's "select ... limit N".
             Me.New(New SqliteCommand(Text.RegularExpressions.Regex.Replace(cmdText, "^\s*select\s+top\s+(\d+)\s+(.*)$", "select $2 limit $1",
                 Text.RegularExpressions.RegexOptions.IgnoreCase Or Text.RegularExpressions.RegexOptions.Singleline), connection.Connection))
+            connection.Commands.Add(Command)
         End Sub
 
         Friend Sub New(ByVal command As SqliteCommand)
@@ -84,6 +94,10 @@ Namespace Global.System.Data.OleDb
             rowsLeft -= 1
             Return rowsLeft >= 0
         End Function
+
+        ' Its SQLite reader is closed already, in ExecuteReader.
+        Public Sub Close()
+        End Sub
     End Class
 
     Public Class OleDbDataAdapter
@@ -92,6 +106,8 @@ Namespace Global.System.Data.OleDb
         Public Sub New(ByVal selectCommandText As String, ByVal selectConnection As OleDbConnection)
             SelectCommand = New OleDbCommand(selectCommandText, selectConnection)
             Adapter = New SqliteDataAdapter(SelectCommand.Command)
+            ' So are the commands that a command builder makes for Update.
+            AddHandler Adapter.RowUpdated, Sub(sender, e) selectConnection.Commands.Add(e.Command)
         End Sub
 
         Public Sub New(ByVal selectCommandText As String, ByVal selectConnectionString As String)

@@ -78,6 +78,11 @@ Public NotInheritable Class Server
         Return Sql(DataFile, "select " & column & " from Hardware order by Id").Rows.Cast(Of DataRow).Select(Function(r) r(0)).ToArray()
     End Function
 
+    ' How many files this process holds open on data.mdb.
+    Public Shared Function OpenHandles() As Integer
+        Return Directory.GetFiles("/proc/self/fd").Count(Function(fd) New Mono.Unix.UnixSymbolicLinkInfo(fd).ContentsPath = DataFile)
+    End Function
+
     Public Shared Function WaitForm(ByVal typeName As String) As Form
         For i = 1 To 300
             For Each open As Form In Application.OpenForms

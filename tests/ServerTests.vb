@@ -157,6 +157,7 @@ Public Class ServerTests
             server.Submit(Server.ClientLine("张三", server.Form.netid), Server.ClientLine("王五", server.Form.netid)).Wait()
             Assert.Contains("王五的信息提交", server.Ui(Function() server.Find(Of TextBox)("TextBox1").Text))
             Assert.Equal({"王五"}, Server.Stored())
+            Assert.Equal(0, Server.OpenHandles())
         End Using
     End Sub
 

@@ -14,6 +14,7 @@ Module Module1
             ' A missing name still returns True with strValue set to Nothing; a value that can't
             ' convert to String returns False.
             strValue = RKey.GetValue(strName)
+            RKey.Close()
             Return True
         Catch ex As Exception
             Return False

@@ -169,6 +169,7 @@ Public Class Form1
                             Dim CMD2 As OleDb.OleDbCommand = New OleDb.OleDbCommand(sqlstr, CN2)
                             AddParameters(CMD2, Name5, bum, Cpu, zhuban, neicun, yingpan, xianka, xianshiqi, Os, clientIP, Zhuji, Bz, ruanjian, MAC)
                             CMD2.ExecuteNonQuery()
+                            CN2.Close()
                         Else
                             If MAC.Contains(netid) = True Then
                                 Dim sqlstr As String = "Update Hardware Set [使用人] = ?,[部门] = ?,[CPU] = ?,[主板] = ?,[内存] = ?,[硬盘] = ?,[显卡] = ?,[显示器] = ?,[操作系统] = ?,[ip] = ?,[计算机名] = ?,[备注] = ?,[软件列表] = ?  WHERE [MAC地址] = ?"
@@ -177,6 +178,7 @@ Public Class Form1
                                 Dim CMD2 As OleDb.OleDbCommand = New OleDb.OleDbCommand(sqlstr, CN2)
                                 AddParameters(CMD2, Name5, bum, Cpu, zhuban, neicun, yingpan, xianka, xianshiqi, Os, clientIP, Zhuji, Bz, ruanjian, MAC)
                                 CMD2.ExecuteNonQuery()
+                                CN2.Close()
                             Else
                                 MessageBox.Show("收到新信息，注册后可添加非本机信息！", "温馨提示：", MessageBoxButtons.OK, MessageBoxIcon.None, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
                             End If
@@ -267,10 +269,12 @@ Public Class Form1
         AddParameters(cm, sqlstr)
         dr = cm.ExecuteReader
         If dr.Read = True Then
-            Return True
+            exsql = True
         Else
-            Return False
+            exsql = False
         End If
+        dr.Close()
+        cn.Close()
     End Function
     '''''开始侦听按钮
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
@@ -632,6 +636,7 @@ Public Class Form1
         cn4.Open()
         Dim com4 As OleDb.OleDbCommand = New OleDb.OleDbCommand(s4, cn4)
         MsgBox(com4.ExecuteScalar())
+        cn4.Close()
     End Sub
     Private Sub TabPage1_Click(sender As System.Object, e As System.EventArgs) Handles TabPage1.Click
 
