@@ -151,7 +151,7 @@ Public NotInheritable Class Server
     End Function
 
     Public Shared Function ClientLine(ByVal user As String, ByVal mac As String) As String
-        Return "使用人:" & user & "|部门:财务部|CPU:i5-8400|主板:B360M|内存:8G|硬盘:500G|显卡:UHD630|显示器:P2419H|操作系统:Windows 10|MAC地址:" & mac & "|IP:127.0.0.1|计算机名:PC-01|软件列表:WPS;QQ;微信|备注:新机"
+        Return "使用人:" & user & "|部门:财务部|CPU:i5-8400|主板:B360M|内存:8G|硬盘:500G|显卡:UHD630|显示器:P2419H|操作系统:Windows 10|MAC地址:" & mac & "|IP:127.0.0.1|计算机名:PC-01|软件列表:WPS;CPU-Z;微信|备注:内存已升级"
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -34,7 +34,7 @@ Public Class ServerTests
             server.Submit(Server.ClientLine("张三", server.Form.netid)).Wait()
             Assert.Contains("张三的信息提交", server.Ui(Function() server.Find(Of TextBox)("TextBox1").Text))
             Dim row = Server.Sql(Server.DataFile, "select * from Hardware").Rows.Cast(Of DataRow).Single()
-            Assert.Equal({"张三", "财务部", "i5-8400", server.Form.netid, "127.0.0.1", "PC-01", "WPS;QQ;微信", "新机"},
+            Assert.Equal({"张三", "财务部", "i5-8400", server.Form.netid, "127.0.0.1", "PC-01", "WPS;CPU-Z;微信", "内存已升级"},
                          {row("使用人"), row("部门"), row("CPU"), row("MAC地址"), row("IP"), row("计算机名"), row("软件列表"), row("备注")})
         End Using
     End Sub

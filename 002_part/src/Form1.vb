@@ -107,33 +107,33 @@ Public Class Form1
                     '使用FOR循环得到复数个每一个的值
                     For i = 0 To Count
                         Space = Disk(i)
-                        If Space.Contains("CPU") = True Then
+                        If Space.StartsWith("CPU") = True Then
                             Cpu = Disk(i).Replace("CPU:", "")
-                        ElseIf Space.Contains("主板:") = True Then
+                        ElseIf Space.StartsWith("主板:") = True Then
                             zhuban = Disk(i).Replace("主板:", "")
-                        ElseIf Space.Contains("内存") = True Then
+                        ElseIf Space.StartsWith("内存") = True Then
                             neicun = neicun + Disk(i)
-                        ElseIf Space.Contains("硬盘") = True Then
+                        ElseIf Space.StartsWith("硬盘") = True Then
                             yingpan = yingpan + Disk(i)
-                        ElseIf Space.Contains("显卡") = True Then
+                        ElseIf Space.StartsWith("显卡") = True Then
                             xianka = xianka + Disk(i)
-                        ElseIf Space.Contains("显示器") = True Then
+                        ElseIf Space.StartsWith("显示器") = True Then
                             xianshiqi = xianshiqi + Disk(i)
-                        ElseIf Space.Contains("使用人") = True Then
+                        ElseIf Space.StartsWith("使用人") = True Then
                             Name5 = Disk(i).Replace("使用人:", "")
-                        ElseIf Space.Contains("部门") = True Then
+                        ElseIf Space.StartsWith("部门") = True Then
                             bum = Disk(i).Replace("部门:", "")
-                        ElseIf Space.Contains("MAC地址") = True Then
+                        ElseIf Space.StartsWith("MAC地址") = True Then
                             MAC = Disk(i).Replace("MAC地址:", "")
-                        ElseIf Space.Contains("操作系统") = True Then
+                        ElseIf Space.StartsWith("操作系统") = True Then
                             Os = Disk(i).Replace("操作系统:", "")
-                        ElseIf Space.Contains("IP") = True Then
+                        ElseIf Space.StartsWith("IP") = True Then
                             clientIP = Disk(i).Replace("IP:", "")
-                        ElseIf Space.Contains("计算机名") = True Then
+                        ElseIf Space.StartsWith("计算机名") = True Then
                             Zhuji = Disk(i).Replace("计算机名:", "")
-                        ElseIf Space.Contains("软件列表") = True Then
+                        ElseIf Space.StartsWith("软件列表") = True Then
                             ruanjian = Disk(i).Replace("软件列表:", "")
-                        ElseIf Space.Contains("备注") = True Then
+                        ElseIf Space.StartsWith("备注") = True Then
                             Bz = Disk(i).Replace("备注:", "")
                         End If
                     Next
