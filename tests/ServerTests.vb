@@ -147,6 +147,11 @@ Public Class ServerTests
             Next
             Assert.Equal({"张三", "李四", "王五"}, Server.Stored())
             Assert.Equal(3, server.Ui(Function() server.Find(Of DataGridView)("DataGridView1").Rows.Count - 1))
+            Server.Sql(Server.DataFile, "create trigger refuse before insert on Hardware begin select raise(abort, 'refused'); end")
+            server.ClickLater("Button8")
+            Server.AnswerFileDialog(other)
+            Assert.Contains("refused", Server.AnswerMessage())
+            Assert.Equal(3, Server.Stored().Length)
         End Using
     End Sub
 

@@ -627,6 +627,7 @@ Public Class Form1
                 da2.Update(dt)
 
             Catch ex As Exception
+                MsgBox(ex.Message)
             End Try
         End If
     End Sub
