@@ -15,7 +15,16 @@ Public Class ServerTests
 
     <Fact>
     Public Sub StartServiceListensOnThePortAndWritesIpFile()
+        Dim busy As New Net.Sockets.TcpListener(Net.IPAddress.Any, 0)
+        busy.Start()
         Using server As New Server()
+            server.Ui(Sub()
+                          server.Find(Of TextBox)("TextBox5").Text = CType(busy.LocalEndpoint, Net.IPEndPoint).Port
+                          server.Find(Of Button)("Button1").PerformClick()
+                      End Sub)
+            Assert.NotEqual("", Server.AnswerMessage())
+            Assert.Equal("服务尚未启动", server.Ui(Function() server.Find(Of Label)("Label1").Text))
+            busy.Stop()
             server.StartService()
             Assert.Equal("服务已经启动！", server.Ui(Function() server.Find(Of Label)("Label1").Text))
             Assert.StartsWith("服务器IP:", server.Ui(Function() server.Find(Of Label)("Label2").Text))

@@ -47,10 +47,20 @@ Public Class Form1
 
     '''''开始侦听工作程序
     Private Sub dowork()
-        Dim sport As Integer = TextBox5.Text
-        Dim ipAny As IPAddress = System.Net.IPAddress.Any
-        tlTcpListen = New TcpListener(ipAny, sport)   '侦听实例
-        tlTcpListen.Start()                                  '开始侦听
+        Try
+            Dim sport As Integer = TextBox5.Text
+            Dim ipAny As IPAddress = System.Net.IPAddress.Any
+            tlTcpListen = New TcpListener(ipAny, sport)   '侦听实例
+            tlTcpListen.Start()                                  '开始侦听
+        Catch ex As Exception
+            Me.Invoke(New EventHandler(Sub()
+                                           Label1.Text = "服务尚未启动"
+                                           Button1.Enabled = True
+                                           TextBox5.Enabled = True
+                                           MessageBox.Show(ex.Message, "错误")
+                                       End Sub))
+            Exit Sub
+        End Try
         lstClient = New List(Of TcpClient)                   '创建时定义出客户端实例  
         lstClient.Clear()
         Do
