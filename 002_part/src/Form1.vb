@@ -459,6 +459,7 @@ Public Class Form1
             Dim ds As New OleDb.OleDbCommandBuilder(da)
             da.Update(dt)
             MessageBox.Show("保存成功", "温馨提示：")
+            Return True
 
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -585,7 +586,7 @@ Public Class Form1
         If DataGridView1.Columns(DataGridView1.CurrentCell.ColumnIndex).Name = "软件列表" Then
             Try
                 Form2.Show()
-                Form2.TextBox1.Text = DataGridView1.CurrentCell.Value.replace(";", vbCrLf)
+                Form2.TextBox1.Text = Convert.ToString(DataGridView1.CurrentCell.Value).Replace(";", vbCrLf)
             Catch c As Exception
             End Try
         End If
