@@ -90,18 +90,9 @@ Public Class Form1
             End If
             Dim sysm As String = DateTime.Now.ToShortTimeString()
             If sRead <> "STOP" And sRead <> "" Then
-                Dim txtbo As Boolean = TextBox1.InvokeRequired
-                If txtbo = True Then
-                    Dim Space As String = sRead
-                    Dim delimStr As String = "|"
-                    Dim Disk() As String = sRead.Split(delimStr)
-                    Dim i As Integer
-
-                    '得到Disk()的长度
-                    Dim Count As Integer
-                    Count = Disk.Count - 1
+                If TextBox1.InvokeRequired = True Then
                     Dim Cpu As String
-                    Dim Name5 As String
+                    Dim userName As String
                     Dim zhuban As String
                     Dim neicun As String
                     Dim yingpan As String
@@ -111,40 +102,39 @@ Public Class Form1
                     Dim clientIP As String
                     Dim Zhuji As String
                     Dim Os As String
-                    Dim bum As String
+                    Dim bumen As String
                     Dim Bz As String
                     Dim ruanjian As String
                     '使用FOR循环得到复数个每一个的值
-                    For i = 0 To Count
-                        Space = Disk(i)
-                        If Space.StartsWith("CPU") = True Then
-                            Cpu = Disk(i).Replace("CPU:", "")
-                        ElseIf Space.StartsWith("主板:") = True Then
-                            zhuban = Disk(i).Replace("主板:", "")
-                        ElseIf Space.StartsWith("内存") = True Then
-                            neicun = neicun + Disk(i)
-                        ElseIf Space.StartsWith("硬盘") = True Then
-                            yingpan = yingpan + Disk(i)
-                        ElseIf Space.StartsWith("显卡") = True Then
-                            xianka = xianka + Disk(i)
-                        ElseIf Space.StartsWith("显示器") = True Then
-                            xianshiqi = xianshiqi + Disk(i)
-                        ElseIf Space.StartsWith("使用人") = True Then
-                            Name5 = Disk(i).Replace("使用人:", "")
-                        ElseIf Space.StartsWith("部门") = True Then
-                            bum = Disk(i).Replace("部门:", "")
-                        ElseIf Space.StartsWith("MAC地址") = True Then
-                            MAC = Disk(i).Replace("MAC地址:", "")
-                        ElseIf Space.StartsWith("操作系统") = True Then
-                            Os = Disk(i).Replace("操作系统:", "")
-                        ElseIf Space.StartsWith("IP") = True Then
-                            clientIP = Disk(i).Replace("IP:", "")
-                        ElseIf Space.StartsWith("计算机名") = True Then
-                            Zhuji = Disk(i).Replace("计算机名:", "")
-                        ElseIf Space.StartsWith("软件列表") = True Then
-                            ruanjian = Disk(i).Replace("软件列表:", "")
-                        ElseIf Space.StartsWith("备注") = True Then
-                            Bz = Disk(i).Replace("备注:", "")
+                    For Each field As String In sRead.Split("|"c)
+                        If field.StartsWith("CPU") = True Then
+                            Cpu = field.Replace("CPU:", "")
+                        ElseIf field.StartsWith("主板:") = True Then
+                            zhuban = field.Replace("主板:", "")
+                        ElseIf field.StartsWith("内存") = True Then
+                            neicun = neicun + field
+                        ElseIf field.StartsWith("硬盘") = True Then
+                            yingpan = yingpan + field
+                        ElseIf field.StartsWith("显卡") = True Then
+                            xianka = xianka + field
+                        ElseIf field.StartsWith("显示器") = True Then
+                            xianshiqi = xianshiqi + field
+                        ElseIf field.StartsWith("使用人") = True Then
+                            userName = field.Replace("使用人:", "")
+                        ElseIf field.StartsWith("部门") = True Then
+                            bumen = field.Replace("部门:", "")
+                        ElseIf field.StartsWith("MAC地址") = True Then
+                            MAC = field.Replace("MAC地址:", "")
+                        ElseIf field.StartsWith("操作系统") = True Then
+                            Os = field.Replace("操作系统:", "")
+                        ElseIf field.StartsWith("IP") = True Then
+                            clientIP = field.Replace("IP:", "")
+                        ElseIf field.StartsWith("计算机名") = True Then
+                            Zhuji = field.Replace("计算机名:", "")
+                        ElseIf field.StartsWith("软件列表") = True Then
+                            ruanjian = field.Replace("软件列表:", "")
+                        ElseIf field.StartsWith("备注") = True Then
+                            Bz = field.Replace("备注:", "")
                         End If
                     Next
                     If MAC = "" Then
@@ -157,7 +147,7 @@ Public Class Form1
                     If MAC.Length >= 244 Then
                         MAC = Strings.Left(MAC, 244)
                     End If
-                    Dim msgText As String = sysm & " " & Name5 & "的信息提交" & vbCrLf
+                    Dim msgText As String = sysm & " " & userName & "的信息提交" & vbCrLf
 
                     Me.Invoke(New EventHandler(Sub() TextBox1.AppendText(msgText)))
                     moc2 = searcher.Get()
@@ -177,7 +167,7 @@ Public Class Form1
                             Dim CN2 As OleDb.OleDbConnection = New OleDb.OleDbConnection(cnStr)
                             CN2.Open()
                             Dim CMD2 As OleDb.OleDbCommand = New OleDb.OleDbCommand(sqlstr, CN2)
-                            AddParameters(CMD2, Name5, bum, Cpu, zhuban, neicun, yingpan, xianka, xianshiqi, Os, clientIP, Zhuji, Bz, ruanjian, MAC)
+                            AddParameters(CMD2, userName, bumen, Cpu, zhuban, neicun, yingpan, xianka, xianshiqi, Os, clientIP, Zhuji, Bz, ruanjian, MAC)
                             CMD2.ExecuteNonQuery()
                             CN2.Close()
                         Else
@@ -186,7 +176,7 @@ Public Class Form1
                                 Dim CN2 As OleDb.OleDbConnection = New OleDb.OleDbConnection(cnStr)
                                 CN2.Open()
                                 Dim CMD2 As OleDb.OleDbCommand = New OleDb.OleDbCommand(sqlstr, CN2)
-                                AddParameters(CMD2, Name5, bum, Cpu, zhuban, neicun, yingpan, xianka, xianshiqi, Os, clientIP, Zhuji, Bz, ruanjian, MAC)
+                                AddParameters(CMD2, userName, bumen, Cpu, zhuban, neicun, yingpan, xianka, xianshiqi, Os, clientIP, Zhuji, Bz, ruanjian, MAC)
                                 CMD2.ExecuteNonQuery()
                                 CN2.Close()
                             Else
@@ -197,14 +187,14 @@ Public Class Form1
                     Else
                         If ZCed = True Then
                             Dim da As New OleDb.OleDbDataAdapter("SELECT * from Hardware", cnStr)
-                            Dim cBuider As New OleDb.OleDbCommandBuilder(da)
-                            Dim ds As New DataTable
+                            Dim cBuilder As New OleDb.OleDbCommandBuilder(da)
+                            Dim dt As New DataTable
 
-                            da.Fill(ds)
+                            da.Fill(dt)
                             ''''''填表代码
-                            Dim dRow As DataRow = ds.Rows.Add
-                            dRow("使用人") = Name5
-                            dRow("部门") = bum
+                            Dim dRow As DataRow = dt.Rows.Add
+                            dRow("使用人") = userName
+                            dRow("部门") = bumen
                             dRow("CPU") = Cpu
                             dRow("主板") = zhuban
                             dRow("内存") = neicun
@@ -217,17 +207,16 @@ Public Class Form1
                             dRow("ip") = clientIP
                             dRow("备注") = Bz
                             dRow("软件列表") = ruanjian
-                            dRow = Nothing
-                            da.Update(ds)
+                            da.Update(dt)
                         Else
                             If MAC.Contains(netid) = True Then
                                 Dim da As New OleDb.OleDbDataAdapter("SELECT * from Hardware", cnStr)
-                                Dim cBuider As New OleDb.OleDbCommandBuilder(da)
-                                Dim ds As New DataTable
-                                da.Fill(ds)
-                                Dim dRow As DataRow = ds.Rows.Add
-                                dRow("使用人") = Name5
-                                dRow("部门") = bum
+                                Dim cBuilder As New OleDb.OleDbCommandBuilder(da)
+                                Dim dt As New DataTable
+                                da.Fill(dt)
+                                Dim dRow As DataRow = dt.Rows.Add
+                                dRow("使用人") = userName
+                                dRow("部门") = bumen
                                 dRow("cpu") = Cpu
                                 dRow("主板") = zhuban
                                 dRow("内存") = neicun
@@ -240,8 +229,7 @@ Public Class Form1
                                 dRow("ip") = clientIP
                                 dRow("备注") = Bz
                                 dRow("软件列表") = ruanjian
-                                dRow = Nothing
-                                da.Update(ds)
+                                da.Update(dt)
                             Else
                                 MessageBox.Show("收到新信息，注册后可添加非本机信息！", "温馨提示：", MessageBoxButtons.OK, MessageBoxIcon.None, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
                             End If
@@ -270,13 +258,13 @@ Public Class Form1
             cmd.Parameters.AddWithValue("?", If(v, ""))
         Next
     End Sub
-    Private Function exsql(ByVal sqlstr As String) As Boolean
+    Private Function exsql(ByVal mac As String) As Boolean
         Dim sql As String, cn As OleDb.OleDbConnection, cm As OleDb.OleDbCommand, dr As OleDb.OleDbDataReader
         sql = "Select [MAC地址] from Hardware where [MAC地址] = ?"
         cn = New OleDb.OleDbConnection(cnStr)
         cn.Open()
         cm = New OleDb.OleDbCommand(sql, cn)
-        AddParameters(cm, sqlstr)
+        AddParameters(cm, mac)
         dr = cm.ExecuteReader
         If dr.Read = True Then
             exsql = True
