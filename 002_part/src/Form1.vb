@@ -49,8 +49,7 @@ Public Class Form1
     Private Sub dowork()
         Try
             Dim sport As Integer = TextBox5.Text
-            Dim ipAny As IPAddress = System.Net.IPAddress.Any
-            tlTcpListen = New TcpListener(ipAny, sport)   '侦听实例
+            tlTcpListen = New TcpListener(IPAddress.Any, sport)   '侦听实例
             tlTcpListen.Start()                                  '开始侦听
         Catch ex As Exception
             Me.Invoke(New EventHandler(Sub()
@@ -289,7 +288,7 @@ Public Class Form1
         thThreadRead = New Thread(AddressOf Me.dowork)
         thThreadRead.IsBackground = True
         thThreadRead.Start()
-        Button1.Enabled = 0
+        Button1.Enabled = False
         Label1.Text = "服务已经启动！"
         Label2.Text = "服务器IP:" + ip
         Label1.ForeColor = Color.Red
@@ -297,7 +296,7 @@ Public Class Form1
         Dim sw As StreamWriter = New StreamWriter(Application.StartupPath + "\IP.TXT")
         sw.WriteLine("**此文件为客户端IP配置文件**" & vbCrLf & "**请在下方输入服务器IP地址****" & vbCrLf & "IP:" + ip + vbCrLf & "**请在下方填写端口号默认为8000**" & vbCrLf & "Port:" + TextBox5.Text)
         sw.Close()
-        TextBox5.Enabled = 0
+        TextBox5.Enabled = False
     End Sub
     '''''关闭窗体释放内存
     Private Sub Form1_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
@@ -354,7 +353,7 @@ Public Class Form1
             End
         End If
         ComboBox1.Text = "使用人"
-        TextBox5.Text = 8000
+        TextBox5.Text = iPort
 
         '-----------------注册合法性判断
         Dim iprd As New Random()
