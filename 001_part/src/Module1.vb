@@ -5,9 +5,9 @@ Module Module1
     Private Function GetValueFromRegistry(ByVal strKey As String, ByVal strName As String, ByRef strValue As String) As Boolean
         Try
             Dim RKey As RegistryKey
-            Dim RgkLocalMAchine As RegistryKey
-            RgkLocalMAchine = My.Computer.Registry.LocalMachine
-            RKey = RgkLocalMAchine.OpenSubKey(strKey)
+            Dim RgkLocalMachine As RegistryKey
+            RgkLocalMachine = My.Computer.Registry.LocalMachine
+            RKey = RgkLocalMachine.OpenSubKey(strKey)
             If RKey Is Nothing Then
                 Return False
             End If

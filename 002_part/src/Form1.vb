@@ -443,7 +443,7 @@ Public Class Form1
             Dim dt As DataTable
             dt = DataGridView1.DataSource
             Dim da As New OleDb.OleDbDataAdapter("select * from Hardware where 1=2", cnStr)
-            Dim ds As New OleDb.OleDbCommandBuilder(da)
+            Dim cBuilder As New OleDb.OleDbCommandBuilder(da)
             da.Update(dt)
             MessageBox.Show("保存成功", "温馨提示：")
             Return True
@@ -563,9 +563,9 @@ Public Class Form1
     '''''筛选
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
         Dim dt As DataTable = DataGridView1.DataSource
-        Dim i As String
-        i = ComboBox1.Text & " like '%" & TextBox4.Text.Replace("'", "''") & "%'"
-        dt.DefaultView.RowFilter = i
+        Dim rowFilter As String
+        rowFilter = ComboBox1.Text & " like '%" & TextBox4.Text.Replace("'", "''") & "%'"
+        dt.DefaultView.RowFilter = rowFilter
         CMCont()
     End Sub
     '双击单元格弹出对话框
@@ -583,10 +583,10 @@ Public Class Form1
         F.Filter = "mdb|*mdb"
 
         If F.ShowDialog = Windows.Forms.DialogResult.OK Then
-            Dim Path As String = System.IO.Path.GetFullPath(F.FileName)
+            Dim mdbPath As String = Path.GetFullPath(F.FileName)
 
             'OLe 连接
-            Dim mergeCnStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path & ";Persist Security Info=False"
+            Dim mergeCnStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & mdbPath & ";Persist Security Info=False"
             Dim cn As OleDb.OleDbConnection = New OleDb.OleDbConnection(mergeCnStr)
             cn.Open()
             Dim SQL As String = "Select * From Hardware"
@@ -613,7 +613,6 @@ Public Class Form1
                 R("计算机名") = ds.Tables(0).Rows(i).Item("计算机名")
                 R("软件列表") = ds.Tables(0).Rows(i).Item("软件列表")
                 R("备注") = ds.Tables(0).Rows(i).Item("备注")
-                R = Nothing
             Next
             cn.Close()
             '更新
@@ -621,7 +620,7 @@ Public Class Form1
                 Dim dt As DataTable
                 dt = DataGridView1.DataSource
                 Dim da2 As New OleDb.OleDbDataAdapter("select * from Hardware where 1=2", cnStr)
-                Dim ds2 As New OleDb.OleDbCommandBuilder(da2)
+                Dim cBuilder2 As New OleDb.OleDbCommandBuilder(da2)
                 da2.Update(dt)
 
             Catch ex As Exception
